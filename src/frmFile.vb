@@ -223,7 +223,7 @@ Public Class frmFile
             objElemItem = objElemRoot.ChildNodes.Item(mintItemIndex)
 
             'Populate controls in form based on attribute values stored in XML
-            If objElemItem.Attributes.Item("type").Value = "dir" Then
+            If objElemItem.Attributes("type").Value = "dir" Then
                 ' Setting the radio buttons fires _toggleWCEnabled, which clears both wildcard
                 ' boxes for file items. The type must therefore be set before the wildcard
                 ' attributes are loaded below, or they would be wiped.
@@ -231,14 +231,14 @@ Public Class frmFile
             Else
                 Me.radMTFile.Checked = True
             End If
-            Me.txtFrom.Text = objElemItem.Attributes.Item("source").Value
-            Me.txtTo.Text = objElemItem.Attributes.Item("destination").Value
-            If Not objElemItem.Attributes.Item("deletedest") Is Nothing AndAlso objElemItem.Attributes.Item("deletedest").Value.ToLower = "true" Then
+            Me.txtFrom.Text = objElemItem.Attributes("source").Value
+            Me.txtTo.Text = objElemItem.Attributes("destination").Value
+            If Not objElemItem.Attributes("deletedest") Is Nothing AndAlso objElemItem.Attributes("deletedest").Value.ToLower = "true" Then
                 Me.chkDeleteDest.Checked = True
             End If
             ' A missing enabled attribute means enabled, the same default a new entry gets.
-            If Not objElemItem.Attributes.Item("enabled") Is Nothing Then
-                If objElemItem.Attributes.Item("enabled").Value.ToLower = "true" Then
+            If Not objElemItem.Attributes("enabled") Is Nothing Then
+                If objElemItem.Attributes("enabled").Value.ToLower = "true" Then
                     Me.chkEnabled.Checked = True
                 End If
             Else
@@ -246,31 +246,31 @@ Public Class frmFile
             End If
             ' Wildcards are loaded only for directory items, matching _toggleWCEnabled, which
             ' keeps both boxes empty and disabled for files.
-            If Not objElemItem.Attributes.Item("wildcard") Is Nothing AndAlso Me.radMTDirectory.Checked = True Then
-                Me.txtWildCard.Text = objElemItem.Attributes.Item("wildcard").Value
+            If Not objElemItem.Attributes("wildcard") Is Nothing AndAlso Me.radMTDirectory.Checked = True Then
+                Me.txtWildCard.Text = objElemItem.Attributes("wildcard").Value
             End If
-            If Not objElemItem.Attributes.Item("excludewildcard") Is Nothing AndAlso Me.radMTDirectory.Checked = True Then
-                Me.txtExcludeWildCard.Text = objElemItem.Attributes.Item("excludewildcard").Value
+            If Not objElemItem.Attributes("excludewildcard") Is Nothing AndAlso Me.radMTDirectory.Checked = True Then
+                Me.txtExcludeWildCard.Text = objElemItem.Attributes("excludewildcard").Value
             End If
             ' The comparison is case-sensitive, unlike deletedest and enabled. Save always writes
             ' lowercase, so values written by this form match. A missing attribute leaves
             ' differential unchecked.
-            If Not objElemItem.Attributes.Item("differential") Is Nothing AndAlso objElemItem.Attributes.Item("differential").Value = "true" Then
+            If Not objElemItem.Attributes("differential") Is Nothing AndAlso objElemItem.Attributes("differential").Value = "true" Then
                 Me.chkDif.Checked = True
             Else
                 Me.chkDif.Checked = False
             End If
-            If Not objElemItem.Attributes.Item("sourceusername") Is Nothing Then
-                CredentialsSource.UserName = objElemItem.Attributes.Item("sourceusername").Value
+            If Not objElemItem.Attributes("sourceusername") Is Nothing Then
+                CredentialsSource.UserName = objElemItem.Attributes("sourceusername").Value
             End If
-            If Not objElemItem.Attributes.Item("sourcepassword") Is Nothing Then
-                CredentialsSource.Password = objElemItem.Attributes.Item("sourcepassword").Value
+            If Not objElemItem.Attributes("sourcepassword") Is Nothing Then
+                CredentialsSource.Password = objElemItem.Attributes("sourcepassword").Value
             End If
-            If Not objElemItem.Attributes.Item("destinationusername") Is Nothing Then
-                CredentialsDestination.UserName = objElemItem.Attributes.Item("destinationusername").Value
+            If Not objElemItem.Attributes("destinationusername") Is Nothing Then
+                CredentialsDestination.UserName = objElemItem.Attributes("destinationusername").Value
             End If
-            If Not objElemItem.Attributes.Item("destinationpassword") Is Nothing Then
-                CredentialsDestination.Password = objElemItem.Attributes.Item("destinationpassword").Value
+            If Not objElemItem.Attributes("destinationpassword") Is Nothing Then
+                CredentialsDestination.Password = objElemItem.Attributes("destinationpassword").Value
             End If
 
         Else
