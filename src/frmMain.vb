@@ -185,7 +185,7 @@ Partial Friend Class frmMain
             ' executing assembly.
             If File.Exists(gstrProjectFile) = False Then
 
-                mstrFilePath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+                mstrFilePath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
                 mstrFilePath += "\" & gstrProjectFile
 
             End If
@@ -366,6 +366,8 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub _writeToLogFile(ByVal Message As String)
+        If AppControl.Instance.LoggingMode = Enums.EnumLoggingMode.DiagnosticLogging Then WindowUtil.WriteToEventLog("[" & mstrProjectName & "] " & Message, "MaxCopy", EventLogEntryType.Information, "Application")
+
         'Do not write to file if the flag is not set or if we have not specified a file to write to
         If Not gblnLog Or gstrLogFilePath.Length = 0 Then Exit Sub
 
