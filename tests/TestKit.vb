@@ -24,16 +24,25 @@ Public Module TestKit
         Application.EnableVisualStyles()
         For Each objMethod As MethodInfo In GetType(TestKit).Assembly.GetTypes().SelectMany(Function(t) t.GetMethods()).Where(Function(m) m.GetCustomAttributes(GetType(TestAttribute), False).Length > 0)
             If strOnly IsNot Nothing AndAlso Not objMethod.Name.Contains(strOnly) Then Continue For
+            Dim strName As String = objMethod.DeclaringType.Name & "." & objMethod.Name
+            Dim intFailedBefore As Integer = intFailed
+            ' A test whose dialog never comes would wait forever: it fails the run after two minutes.
+            Dim objWatchdog As New Threading.Timer(Sub()
+                                                       Console.WriteLine("FAIL " & strName & ": timed out")
+                                                       Console.WriteLine(intPassed & " passed, " & (intFailedBefore + 1) & " failed")
+                                                       Environment.Exit(1)
+                                                   End Sub, Nothing, 120000, Threading.Timeout.Infinite)
             Try
                 Reset()
                 objMethod.Invoke(Nothing, Nothing)
                 If mobjErrors.Count > 0 Then Throw New Exception("In a dialog", mobjErrors(0))
                 intPassed += 1
-                Console.WriteLine("PASS " & objMethod.DeclaringType.Name & "." & objMethod.Name)
+                Console.WriteLine("PASS " & strName)
             Catch objException As Exception
                 intFailed += 1
-                Console.WriteLine("FAIL " & objMethod.DeclaringType.Name & "." & objMethod.Name & ": " & If(objException.InnerException, objException).ToString)
+                Console.WriteLine("FAIL " & strName & ": " & If(objException.InnerException, objException).ToString)
             End Try
+            objWatchdog.Dispose()
         Next
         Console.WriteLine(intPassed & " passed, " & intFailed & " failed")
         Return If(intFailed = 0, 0, 1)
@@ -93,8 +102,18 @@ Public Module TestKit
         Return objFound
     End Function
 
+    ''' <summary>A private field, or a private WithEvents control, of the form.</summary>
     Public Function GetField(ByVal Target As Object, ByVal Name As String) As Object
-        Return Target.GetType.GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Target)
+        Dim objField As FieldInfo = Target.GetType.GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance)
+        If objField IsNot Nothing Then Return objField.GetValue(Target)
+        Return Target.GetType.GetProperty(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Target, Nothing)
+    End Function
+
+    ''' <summary>Lines of the Application event log that Mono keeps in MONO_EVENTLOG_TYPE's folder.</summary>
+    Public Function EventLogText() As String
+        Dim strFolder As String = Path.Combine(Environment.GetEnvironmentVariable("MONO_EVENTLOG_TYPE").Substring(6), "Application")
+        If Not Directory.Exists(strFolder) Then Return String.Empty
+        Return String.Join(vbLf, Directory.GetFiles(strFolder).Select(Function(f) File.ReadAllText(f)))
     End Function
 
     ''' <summary>Calls a form's private member, such as an event handler the designer wires.</summary>
@@ -126,6 +145,8 @@ Public Module TestKit
         Dim objForm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Not mobjSeen.Contains(f))
         If objForm Is Nothing OrElse mobjHandlers.Count = 0 Then Exit Sub
         mobjSeen.Add(objForm)
+        ' A file dialog shows the same form each time, so a form counts as seen only while it is up.
+        AddHandler objForm.VisibleChanged, Sub() If Not objForm.Visible Then mobjSeen.Remove(objForm)
         ' Run after the tick returns, so that a dialog the handler opens gets the next tick.
         Dim objHandler As Action(Of Form) = mobjHandlers.Dequeue()
         objForm.BeginInvoke(Sub()
