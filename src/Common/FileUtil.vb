@@ -11,8 +11,9 @@ Namespace Global.briretor.Common.Util
 
         Public Shared Sub CopyFile(ByVal Source As String, ByVal Destination As String, ByVal Differential As Boolean)
 
+            ' Compared to the second: a file system may keep the times it is given more coarsely.
             If Differential AndAlso File.Exists(Destination) _
-            AndAlso File.GetLastWriteTimeUtc(Destination) = File.GetLastWriteTimeUtc(Source) Then
+            AndAlso File.GetLastWriteTimeUtc(Destination).Ticks \ TimeSpan.TicksPerSecond = File.GetLastWriteTimeUtc(Source).Ticks \ TimeSpan.TicksPerSecond Then
                 Exit Sub
             End If
 

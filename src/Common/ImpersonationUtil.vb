@@ -16,12 +16,20 @@ Namespace Global.briretor.Common.Util
 
             Try
                 Dim objProcess As Process = Process.Start(New ProcessStartInfo("net", _
-                    "use """ & strShare & """ """ & Password & """ ""/user:" & UserName & """") With {.UseShellExecute = False})
+                    "use " & _quote(strShare) & " " & _quote(Password) & " " & _quote("/user:" & UserName)) With {.UseShellExecute = False})
                 objProcess.WaitForExit()
                 Return objProcess.ExitCode = 0
             Catch objException As Exception
                 Return False
             End Try
+        End Function
+
+        ''' <summary>
+        ''' Mono on Unix splits a command line as a shell does, where a backslash escapes the next character.
+        ''' </summary>
+        Private Function _quote(ByVal Value As String) As String
+            If Environment.OSVersion.Platform = PlatformID.Unix Then Value = Value.Replace("\", "\\").Replace("""", "\""")
+            Return """" & Value & """"
         End Function
 
     End Class
