@@ -23,9 +23,9 @@ Public Module TestKit
 
         Application.EnableVisualStyles()
         For Each objMethod As MethodInfo In GetType(TestKit).Assembly.GetTypes().SelectMany(Function(t) t.GetMethods()).Where(Function(m) m.GetCustomAttributes(GetType(TestAttribute), False).Length > 0)
-            If strOnly IsNot Nothing AndAlso Not objMethod.Name.Contains(strOnly) Then Continue For
             Dim strName As String = objMethod.DeclaringType.Name & "." & objMethod.Name
             Dim intFailedBefore As Integer = intFailed
+            If strOnly IsNot Nothing AndAlso Not strName.Contains(strOnly) Then Continue For
             ' A test whose dialog never comes would wait forever: it fails the run after two minutes.
             Dim objWatchdog As New Threading.Timer(Sub()
                                                        Console.WriteLine("FAIL " & strName & ": timed out")
