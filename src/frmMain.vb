@@ -977,7 +977,12 @@ Partial Friend Class frmMain
         Dim strHelpPath As String = My.Application.Info.DirectoryPath & "\user guide.htm"
 
         If File.Exists(strHelpPath) Then
-            System.Diagnostics.Process.Start(strHelpPath)
+            ' Mono opens no document by its name (it answers "Access denied"), so on Unix xdg-open is asked.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                System.Diagnostics.Process.Start("xdg-open", """" & strHelpPath.Replace("\", "/") & """")
+            Else
+                System.Diagnostics.Process.Start(strHelpPath)
+            End If
         Else
             MessageBox.Show("User Guide not found.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
