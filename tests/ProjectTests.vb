@@ -54,6 +54,8 @@ Public Module ProjectTests
                                   objAction.btnSave.PerformClick()
                               End Sub)
                      objProject.btnAddAction.PerformClick()
+                     ' Mono's file dialog opens where it was last used, which an earlier run may have deleted.
+                     objProject.dlgSave.InitialDirectory = Scratch
                      ChooseFile(strFile)
                      objProject.btnSave.PerformClick()
                  End Sub)
@@ -92,6 +94,7 @@ Public Module ProjectEditTests
 
         File.WriteAllText(strBad, "not xml")
         Program.AddMostRecent(strBad)
+        objMain.dlgOpen.InitialDirectory = Scratch
         ChooseFile(strGood)
         objMain.mnuFileOpen.PerformClick()
         Same("Project Name:  Good", objMain.lblTitle.Text, "opened")

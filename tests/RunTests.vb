@@ -14,12 +14,34 @@ Public Module RunTests
     Friend Function Run(ByVal ProjectFile As String, Optional ByVal Verify As Boolean = False, Optional ByVal Main As frmMain = Nothing) As List(Of String)
         Dim objMain As frmMain = If(Main, ProjectTests.OpenMain(ProjectFile))
         objMain.chkVerify.Checked = Verify
-        Answer("OK")
         objMain.RunProject()
-        WaitFor(Function() Not DirectCast(GetField(objMain, "mobjThread"), Thread).IsAlive, "the run")
-        WaitForHandlers()
+        WaitForRun(objMain)
         Return StatusLines(objMain)
     End Function
+
+    ''' <summary>
+    ''' Waits for the run without pumping this thread's messages: the run thread writes to the status
+    ''' list itself, and Mono's controls fail when two threads paint one at once. The closing message
+    ''' is the run thread's own dialog, so it is answered on that thread.
+    ''' </summary>
+    Friend Sub WaitForRun(ByVal Main As frmMain)
+        Dim objThread As Thread = DirectCast(GetField(Main, "mobjThread"), Thread)
+        Dim objAnswered As Form = Nothing
+        Dim dtEnd As Date = Date.Now.AddSeconds(60)
+        While Not objThread.Join(50)
+            If Date.Now > dtEnd Then Throw New Exception("Timed out waiting for the run")
+            Try
+                Dim objBox As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso f IsNot objAnswered)
+                If objBox IsNot Nothing Then
+                    objAnswered = objBox
+                    objBox.BeginInvoke(New Action(Sub() ClickButton(objBox, "OK")))
+                End If
+            Catch objException As InvalidOperationException
+                ' The run thread changed the list of forms meanwhile: look again.
+            End Try
+        End While
+        Application.DoEvents()
+    End Sub
 
     Friend Function StatusLines(ByVal Main As frmMain) As List(Of String)
         Return Main.lstStatus.Items.Cast(Of ListViewItem).Select(Function(i) If(i.ForeColor = Drawing.Color.Red, "!", "") & i.Text.Substring(i.Text.IndexOf("] ") + 2)).ToList
@@ -125,9 +147,11 @@ Public Module RunTests
         objMain = ProjectTests.OpenMain(WriteProject(Item(strSource, strTo), ""))
 
         objMain.RunProject()
-        WaitFor(Function() StatusLines(objMain).Count > 1, "the copy")
+        While objMain.lstStatus.Items.Count < 2
+            Thread.Sleep(10)
+        End While
         objMain.btnAbort.PerformClick()
-        WaitFor(Function() Not DirectCast(GetField(objMain, "mobjThread"), Thread).IsAlive, "the abort")
+        WaitForRun(objMain)
         Same("Execution aborted.", StatusLines(objMain).Last, "last line")
         Check(objMain.btnRun.Enabled AndAlso Directory.GetFiles(strTo).Length < 20000, "stopped early")
 

@@ -82,14 +82,14 @@ Public Module TestKit
 
     ''' <summary>Answers a MessageBox with its button of that text, recording the message.</summary>
     Public Sub Answer(ByVal ButtonText As String)
-        OnDialog(Sub(f) _clickButton(f, ButtonText))
+        OnDialog(Sub(f) ClickButton(f, ButtonText))
     End Sub
 
     ''' <summary>Types the path into a file dialog and accepts it.</summary>
     Public Sub ChooseFile(ByVal FilePath As String)
         OnDialog(Sub(f)
                      Find(Of ComboBox)(f).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = FilePath
-                     _clickButton(f, If(f.Text.StartsWith("Save"), "Save", "Open"))
+                     ClickButton(f, If(f.Text.StartsWith("Save"), "Save", "Open"))
                  End Sub)
     End Sub
 
@@ -135,7 +135,7 @@ Public Module TestKit
         WaitFor(Function() mobjHandlers.Count = 0, "the expected dialogs")
     End Sub
 
-    Private Sub _clickButton(ByVal objForm As Form, ByVal ButtonText As String)
+    Friend Sub ClickButton(ByVal objForm As Form, ByVal ButtonText As String)
         Dim objText As FieldInfo = objForm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         If objText IsNot Nothing Then Messages.Add(Convert.ToString(objText.GetValue(objForm)))
         Find(Of Button)(objForm).First(Function(b) b.Text.Replace("&", "") = ButtonText).PerformClick()
