@@ -735,6 +735,13 @@ Partial Friend Class frmMain
         Dim dtNow As Date
         Dim strNow As String
 
+        ' Under Mono two threads that paint one control crash it, so the run thread hands its lines
+        ' to the form's thread.
+        If lstStatus.InvokeRequired Then
+            lstStatus.Invoke(New Action(Of String, Boolean)(AddressOf DisplayStatus), Message, ShowTotalExecutionTime)
+            Exit Sub
+        End If
+
         dtNow = DateTime.Now
 
         strNow = dtNow.ToString
@@ -761,6 +768,11 @@ Partial Friend Class frmMain
     Private Sub DisplayRedStatus(ByVal Message As String)
         Dim strNow As String
         Dim objItem As ListViewItem
+
+        If lstStatus.InvokeRequired Then
+            lstStatus.Invoke(New Action(Of String)(AddressOf DisplayRedStatus), Message)
+            Exit Sub
+        End If
 
         strNow = DateTime.Now.ToString
 

@@ -29,7 +29,7 @@ Public Module OptionsTests
         ' The next start reads Diagnostic Logging back; the run then logs each status line.
         briretor.Common.AppControl.Instance.LoggingMode = briretor.Common.Enums.EnumLoggingMode.Normal
         Program.Main({strProject, "/run", "/close"})
-        Check(File.ReadAllText(strLog).Contains("Execution complete!"), "log file")
+        RunTests.WaitForLog(strLog)
         Check(EventLogText.Contains("[" & Path.GetFileNameWithoutExtension(strProject) & "] [") AndAlso EventLogText.Contains("Execution complete!"), "event log")
     End Sub
 

@@ -14,34 +14,12 @@ Public Module RunTests
     Friend Function Run(ByVal ProjectFile As String, Optional ByVal Verify As Boolean = False, Optional ByVal Main As frmMain = Nothing) As List(Of String)
         Dim objMain As frmMain = If(Main, ProjectTests.OpenMain(ProjectFile))
         objMain.chkVerify.Checked = Verify
+        Answer("OK")
         objMain.RunProject()
-        WaitForRun(objMain)
+        WaitFor(Function() Not DirectCast(GetField(objMain, "mobjThread"), Thread).IsAlive, "the run")
+        WaitForHandlers()
         Return StatusLines(objMain)
     End Function
-
-    ''' <summary>
-    ''' Waits for the run without pumping this thread's messages: the run thread writes to the status
-    ''' list itself, and Mono's controls fail when two threads paint one at once. The closing message
-    ''' is the run thread's own dialog, so it is answered on that thread.
-    ''' </summary>
-    Friend Sub WaitForRun(ByVal Main As frmMain)
-        Dim objThread As Thread = DirectCast(GetField(Main, "mobjThread"), Thread)
-        Dim objAnswered As Form = Nothing
-        Dim dtEnd As Date = Date.Now.AddSeconds(60)
-        While Not objThread.Join(50)
-            If Date.Now > dtEnd Then Throw New Exception("Timed out waiting for the run")
-            Try
-                Dim objBox As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso f IsNot objAnswered)
-                If objBox IsNot Nothing Then
-                    objAnswered = objBox
-                    objBox.BeginInvoke(New Action(Sub() ClickButton(objBox, "OK")))
-                End If
-            Catch objException As InvalidOperationException
-                ' The run thread changed the list of forms meanwhile: look again.
-            End Try
-        End While
-        Application.DoEvents()
-    End Sub
 
     Friend Function StatusLines(ByVal Main As frmMain) As List(Of String)
         Return Main.lstStatus.Items.Cast(Of ListViewItem).Select(Function(i) If(i.ForeColor = Drawing.Color.Red, "!", "") & i.Text.Substring(i.Text.IndexOf("] ") + 2)).ToList
@@ -147,11 +125,9 @@ Public Module RunTests
         objMain = ProjectTests.OpenMain(WriteProject(Item(strSource, strTo), ""))
 
         objMain.RunProject()
-        While objMain.lstStatus.Items.Count < 2
-            Thread.Sleep(10)
-        End While
+        WaitFor(Function() StatusLines(objMain).Count > 1, "the copy")
         objMain.btnAbort.PerformClick()
-        WaitForRun(objMain)
+        WaitFor(Function() Not DirectCast(GetField(objMain, "mobjThread"), Thread).IsAlive, "the abort")
         Same("Execution aborted.", StatusLines(objMain).Last, "last line")
         Check(objMain.btnRun.Enabled AndAlso Directory.GetFiles(strTo).Length < 20000, "stopped early")
 
@@ -179,16 +155,25 @@ Public Module RunTests
         Check(File.ReadAllLines(strLog).All(Function(l) l.StartsWith("[Logged] [")), "project name")
     End Sub
 
+    ''' <summary>
+    ''' Main can return before the run ends when an earlier test's Exit left a quit message behind.
+    ''' </summary>
+    Friend Sub WaitForLog(ByVal LogFile As String)
+        WaitFor(Function() File.Exists(LogFile) AndAlso File.ReadAllText(LogFile).Contains("Execution complete!"), "the end of the run")
+    End Sub
+
     <Test> Public Sub SchedulerStartRunsAndCloses()
         Dim strLog As String = Path.Combine(Scratch, "run.log")
         Dim strProject As String = WriteProject(Item(MakeTree("src", "a.txt"), Path.Combine(Scratch, "to")), "")
         RegistryUtil.GetUserRegKey("software\briretor\maxcopy", True).SetValue("logfilename", strLog)
 
         Program.Main({strProject, "/run", "/close"})
+        WaitForLog(strLog)
         Check(File.Exists(Path.Combine(Scratch, "to/a.txt")) AndAlso File.ReadAllText(strLog).Contains("Verifying file counts..."), "ran with verification")
         File.Delete(strLog)
         Program.Main({strProject, "/RUN", "/noverify", "/close"})
-        Check(File.ReadAllText(strLog).Contains("Execution complete!") AndAlso Not File.ReadAllText(strLog).Contains("Verifying"), "ran without verification")
+        WaitForLog(strLog)
+        Check(Not File.ReadAllText(strLog).Contains("Verifying"), "ran without verification")
         Same(0, Messages.Count, "no message box")
     End Sub
 

@@ -44,8 +44,10 @@ Public Module TestKit
             End Try
             objWatchdog.Dispose()
         Next
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("software\briretor\maxcopy", False)
         Console.WriteLine(intPassed & " passed, " & intFailed & " failed")
-        Return If(intFailed = 0, 0, 1)
+        ' Ends a run thread that a failed test left behind, too.
+        Environment.Exit(If(intFailed = 0, 0, 1))
     End Function
 
     ''' <summary>
@@ -82,14 +84,14 @@ Public Module TestKit
 
     ''' <summary>Answers a MessageBox with its button of that text, recording the message.</summary>
     Public Sub Answer(ByVal ButtonText As String)
-        OnDialog(Sub(f) ClickButton(f, ButtonText))
+        OnDialog(Sub(f) _clickButton(f, ButtonText))
     End Sub
 
     ''' <summary>Types the path into a file dialog and accepts it.</summary>
     Public Sub ChooseFile(ByVal FilePath As String)
         OnDialog(Sub(f)
                      Find(Of ComboBox)(f).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = FilePath
-                     ClickButton(f, If(f.Text.StartsWith("Save"), "Save", "Open"))
+                     _clickButton(f, If(f.Text.StartsWith("Save"), "Save", "Open"))
                  End Sub)
     End Sub
 
@@ -125,7 +127,8 @@ Public Module TestKit
     Public Sub WaitFor(ByVal Condition As Func(Of Boolean), ByVal What As String, Optional ByVal Seconds As Integer = 30)
         Dim dtEnd As Date = Date.Now.AddSeconds(Seconds)
         While Not Condition()
-            If Date.Now > dtEnd Then Throw New Exception("Timed out waiting for " & What)
+            If Date.Now > dtEnd Then Throw New Exception("Timed out waiting for " & What & " (open: " & _
+                String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType.Name & " " & f.Text & Convert.ToString(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f)))) & ")")
             Application.DoEvents()
             Thread.Sleep(20)
         End While
@@ -135,7 +138,7 @@ Public Module TestKit
         WaitFor(Function() mobjHandlers.Count = 0, "the expected dialogs")
     End Sub
 
-    Friend Sub ClickButton(ByVal objForm As Form, ByVal ButtonText As String)
+    Private Sub _clickButton(ByVal objForm As Form, ByVal ButtonText As String)
         Dim objText As FieldInfo = objForm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         If objText IsNot Nothing Then Messages.Add(Convert.ToString(objText.GetValue(objForm)))
         Find(Of Button)(objForm).First(Function(b) b.Text.Replace("&", "") = ButtonText).PerformClick()
