@@ -140,7 +140,7 @@ Partial Class ucSQLInfo
         'ucSQLInfo
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Inherit
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.UcConnection1)
         Me.Controls.Add(Me.pnlSQLScript)
