@@ -21,7 +21,7 @@ Namespace Global.briretor.Common.Data
             For Each strLine As String In File.ReadAllLines(strPath)
                 intSplit = strLine.IndexOf("="c)
                 If Not strLine.TrimStart.StartsWith("#") AndAlso intSplit > 0 Then
-                    mobjConnections(strLine.Substring(0, intSplit).Trim) = New ConnectionString(strLine.Substring(0, intSplit).Trim, strLine.Substring(intSplit + 1).Trim)
+                    mobjConnections(strLine.Substring(0, intSplit).Trim) = New ConnectionString(strLine.Substring(intSplit + 1).Trim)
                 End If
             Next
         End Sub
@@ -44,19 +44,11 @@ Namespace Global.briretor.Common.Data
 
     Public Class ConnectionString
 
-        Private mstrName As String
         Private mstrConnectionString As String
 
-        Public Sub New(ByVal Name As String, ByVal Value As String)
-            mstrName = Name
+        Public Sub New(ByVal Value As String)
             mstrConnectionString = Value
         End Sub
-
-        Public ReadOnly Property Name() As String
-            Get
-                Return mstrName
-            End Get
-        End Property
 
         Public Overrides Function ToString() As String
             Return mstrConnectionString
