@@ -149,7 +149,7 @@ Partial Public Class frmProject
         End If
 
         ' The new row is numbered one past the last row and added without rebuilding the grid.
-        lvItem.Rows.Add(lvItem.Rows.Count + 1, True, strItemType, ofFile.FromPath, ofFile.ToPath)
+        lvItem.Rows.Add(lvItem.Rows.Count + 1, ofFile.chkEnabled.Checked, strItemType, ofFile.FromPath, ofFile.ToPath)
 
     End Sub
     Private Sub btnCopyUp_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopyUp.Click

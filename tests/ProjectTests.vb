@@ -194,6 +194,16 @@ Public Module ProjectEditTests
                      _grid(objProject, "lvItem").Rows(0).Selected = True
                      CallPrivate(objProject, "lvItem_DoubleClick", Nothing, EventArgs.Empty)
                      Same("1|True|Dir|" & strFrom & "|/z", _rowText(_grid(objProject, "lvItem").Rows(0)), "step row")
+                     OnDialog(Sub(g)
+                                  Dim objFile As frmFile = DirectCast(g, frmFile)
+                                  objFile.radMTDirectory.Checked = True
+                                  objFile.txtFrom.Text = strFrom
+                                  objFile.txtTo.Text = "/y"
+                                  objFile.chkEnabled.Checked = False
+                                  objFile.btnSave.PerformClick()
+                              End Sub)
+                     objProject.btnAddFile.PerformClick()
+                     Same("2|False|Dir|" & strFrom & "|/y", _rowText(_grid(objProject, "lvItem").Rows(1)), "added step row")
 
                      OnDialog(Sub(g)
                                   Dim objAction As frmAction = DirectCast(g, frmAction)
