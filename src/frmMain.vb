@@ -155,6 +155,7 @@ Partial Friend Class frmMain
         Me.DisplayStatus("Execution aborted.")
 
         btnRun.Enabled = True
+        mnuToolsCompare.Enabled = True
 
     End Sub
 
@@ -960,6 +961,9 @@ Partial Friend Class frmMain
             End Select
 
         Catch objException As Exception
+            ' Same abort handling as in _executeProject, so an abort during an action is not
+            ' reported as an action error.
+            If objException.GetType.Name = "ThreadAbortException" Then Exit Sub
             ' strServer is only set for IIS and remote actions, so for command line and SQL
             ' actions nothing follows "on".
             HandleError("Error occurred performing action " & eActionType.ToString & " on " & strServer & " -- " & objException.Message)

@@ -72,14 +72,14 @@ Public Module RunTests
         Dim strSource As String = MakeTree("src", "a.txt", "b.doc", "c.bin", "sub/d.txt", "sub/e.bin")
         Dim strStale As String = MakeTree("clean", "stale.bin")
         Dim objLines As List(Of String) = Run(WriteProject( _
-            Item(strSource, Path.Combine(Scratch, "include"), "wildcard=""txt,doc""") & _
+            Item(strSource.Replace("/", "\") & "\", Path.Combine(Scratch, "include"), "wildcard=""txt,doc""") & _
             Item(strSource, Path.Combine(Scratch, "exclude"), "excludewildcard=""txt""") & _
             Item(strSource, strStale, "deletedest=""true"""), ""), True)
 
         Same("a.txt b.doc sub/d.txt", _files("include"), "include list")
         Same("b.doc c.bin sub/e.bin", _files("exclude"), "exclude list")
         Same("a.txt b.doc c.bin sub/d.txt sub/e.bin", _files("clean"), "deleted first")
-        Check(objLines.Contains("Copying 'txt,doc' files from " & strSource & "  -->  " & Path.Combine(Scratch, "include")) AndAlso _
+        Check(objLines.Contains("Copying 'txt,doc' files from " & strSource.Replace("/", "\") & "\  -->  " & Path.Combine(Scratch, "include")) AndAlso _
               objLines.Contains("Copying files excluding 'txt' from " & strSource & "  -->  " & Path.Combine(Scratch, "exclude")) AndAlso _
               objLines.Contains("Deleting directory " & strStale), "status lines")
         ' The exclude step is counted as a whole directory, so only it differs: 5 source files, 3 copied.
@@ -129,10 +129,18 @@ Public Module RunTests
         objMain.btnAbort.PerformClick()
         WaitFor(Function() Not DirectCast(GetField(objMain, "mobjThread"), Thread).IsAlive, "the abort")
         Same("Execution aborted.", StatusLines(objMain).Last, "last line")
-        Check(objMain.btnRun.Enabled AndAlso Directory.GetFiles(strTo).Length < 20000, "stopped early")
+        Check(objMain.btnRun.Enabled AndAlso objMain.mnuToolsCompare.Enabled AndAlso Directory.GetFiles(strTo).Length < 20000, "stopped early")
 
         objMain.mnuToolsCompare.PerformClick()
         Same("Finished retrieving file counts. --  Source: 20000  Destination: " & Directory.GetFiles(strTo).Length, StatusLines(objMain).Last, "compare")
+
+        ' An abort while an action waits ends the run as quietly.
+        objMain = ProjectTests.OpenMain(WriteProject("", ActionTests.Action(ActionType.CommandLine, "beforeproject", "commandtext=""sleep 10"" commandwait=""true""")))
+        objMain.RunProject()
+        WaitFor(Function() StatusLines(objMain).Contains("Running Command:  sleep 10"), "the action")
+        objMain.btnAbort.PerformClick()
+        WaitFor(Function() Not DirectCast(GetField(objMain, "mobjThread"), Thread).IsAlive, "the abort")
+        Same("Execution aborted.", StatusLines(objMain).Last, "last line after an action")
     End Sub
 
     <Test> Public Sub CredentialsReachTheShare()

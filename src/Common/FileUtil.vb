@@ -51,7 +51,7 @@ Namespace Global.briretor.Common.Util
 
             For Each strFile As String In Directory.GetFiles(Source, "*", SearchOption.AllDirectories)
                 If _matchesWildCard(strFile, WildCards) <> Exclude Then
-                    CopyFile(strFile, Path.Combine(Destination, strFile.Substring(Source.TrimEnd("\"c, "/"c).Length + 1)), Differential)
+                    CopyFile(strFile, Path.Combine(Destination, strFile.Substring(Source.Length).TrimStart("\"c, "/"c)), Differential)
                 End If
             Next
 
