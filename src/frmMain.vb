@@ -50,6 +50,8 @@ Partial Friend Class frmMain
         objOptions = New frmOptions
 
         objOptions.ShowDialog(Me)
+        ' A dialog is not disposed when it closes, and disposing it releases its registry key.
+        objOptions.Dispose()
 
     End Sub
 
@@ -205,8 +207,9 @@ Partial Friend Class frmMain
             gstrLogFilePath = Convert.ToString(objRegKey.GetValue("logfilename"))
         End If
 
-        'This is used when the application is run via the scheduler
-        If gblnCommandLineMode Then
+        'This is used when the application is run via the scheduler. Run! is enabled only once a
+        'project has loaded; without one the run would have no document to read.
+        If gblnCommandLineMode AndAlso btnRun.Enabled Then
 
             ' Set before RunProject because _executeProject reads chkVerify.Checked at the end
             ' of the run.
@@ -414,7 +417,9 @@ Partial Friend Class frmMain
 
         objImpersonation = New ImpersonationUtil
 
-        lstStatus.Items.Clear()
+        ' This runs on its own thread, so the list, buttons and menu are changed on the form's
+        ' thread, as DisplayStatus does.
+        Me.Invoke(New Action(AddressOf lstStatus.Items.Clear))
 
         ' Taken before any status line so that the "Execution complete!" line reports the
         ' whole run.
@@ -422,7 +427,7 @@ Partial Friend Class frmMain
 
         Me.DisplayStatus("Execution started...")
 
-        mnuToolsCompare.Enabled = False
+        Me.Invoke(New Action(Sub() mnuToolsCompare.Enabled = False))
 
         ' Both flags are cleared at the start of each run so that results from an earlier run
         ' do not change this run's final message.
@@ -613,21 +618,23 @@ Partial Friend Class frmMain
         End If
 
         Me.DisplayStatus("Execution complete!", True)
-        btnAbort.Enabled = False
-        btnRun.Enabled = True
-        mnuToolsCompare.Enabled = True
+        Me.Invoke(New Action(Sub()
+                                 btnAbort.Enabled = False
+                                 btnRun.Enabled = True
+                                 mnuToolsCompare.Enabled = True
 
-        ' In close-on-finish mode no message box is shown, so the run can end without anyone
-        ' responding.
-        If Not gblnCloseOnFinish Then
-            If mblnHasError Then
-                WindowUtil.DisplayMessage(Me, "The project completed with errors.")
-            ElseIf mblnHasBadCount Then
-                WindowUtil.DisplayMessage(Me, "The project completed successfully, although the source and destination file counts do not match.", MessageBoxIcon.Warning)
-            Else
-                WindowUtil.DisplayMessage(Me, "The project completed successfully!")
-            End If
-        End If
+                                 ' In close-on-finish mode no message box is shown, so the run can end
+                                 ' without anyone responding.
+                                 If Not gblnCloseOnFinish Then
+                                     If mblnHasError Then
+                                         WindowUtil.DisplayMessage(Me, "The project completed with errors.")
+                                     ElseIf mblnHasBadCount Then
+                                         WindowUtil.DisplayMessage(Me, "The project completed successfully, although the source and destination file counts do not match.", MessageBoxIcon.Warning)
+                                     Else
+                                         WindowUtil.DisplayMessage(Me, "The project completed successfully!")
+                                     End If
+                                 End If
+                             End Sub))
 
         If gblnCloseOnFinish Then
             Application.Exit()

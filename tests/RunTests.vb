@@ -41,7 +41,15 @@ Public Module RunTests
     <Test> Public Sub FileAndDirectoryStepsCopy()
         Dim strSource As String = MakeTree("src", "a.txt", "sub/b.doc", "sub/deep/c.bin")
         Dim strTo As String = Path.Combine(Scratch, "to")
-        Dim objLines As List(Of String) = Run(WriteProject(Item(Path.Combine(strSource, "a.txt"), Path.Combine(strTo, "one.txt")) & Item(strSource, Path.Combine(strTo, "dir")), ""))
+        Dim objMain As frmMain = ProjectTests.OpenMain(WriteProject(Item(Path.Combine(strSource, "a.txt"), Path.Combine(strTo, "one.txt")) & Item(strSource, Path.Combine(strTo, "dir")), ""))
+        Dim objLines As List(Of String)
+        ' The run's thread leaves the form's controls to the form's thread.
+        Control.CheckForIllegalCrossThreadCalls = True
+        Try
+            objLines = Run("", False, objMain)
+        Finally
+            Control.CheckForIllegalCrossThreadCalls = False
+        End Try
 
         Check(File.Exists(Path.Combine(strTo, "one.txt")) AndAlso File.Exists(Path.Combine(strTo, "dir/sub/deep/c.bin")), "copied")
         Same("Execution started...", objLines(0), "first line")
@@ -183,6 +191,10 @@ Public Module RunTests
         WaitForLog(strLog)
         Check(Not File.ReadAllText(strLog).Contains("Verifying"), "ran without verification")
         Same(0, Messages.Count, "no message box")
+
+        ' With no project loaded there is nothing to run.
+        gblnCommandLineMode = True
+        Check(GetField(ProjectTests.OpenMain(), "mobjThread") Is Nothing, "run without a project")
     End Sub
 
 End Module
