@@ -8,6 +8,7 @@ Partial Class frmOptions
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
+            mobjReg.Close()
         End If
         MyBase.Dispose(disposing)
     End Sub
