@@ -131,7 +131,16 @@ Partial Public Class frmProject
         ' Removes by zero-based position, then reloads so the step numbers restart from 1.
         XMLUtil.RemoveNode(oXNItems, intSelectedIndex)
 
+        ' Actions name their copy step by its number, so those of the later steps follow them up
+        ' one place.
+        For Each xnAction As Xml.XmlNode In XMLUtil.FindNode("actions", gobjXmlDoc).ChildNodes
+            If Convert.ToInt32(xnAction.Attributes("relatestoitem").Value) > intSelectedIndex + 1 Then
+                XMLUtil.AddNodeAttribute("relatestoitem", (Convert.ToInt32(xnAction.Attributes("relatestoitem").Value) - 1).ToString, gobjXmlDoc, xnAction)
+            End If
+        Next
+
         _loadItems()
+        _loadActions()
 
     End Sub
 
@@ -528,6 +537,7 @@ Partial Public Class frmProject
         ' The XML node is moved after the grid, using the index from before the move, so both
         ' end up in the same order.
         XMLUtil.MoveChildNode(gobjXmlDoc, ParentNode, SelectedIndex, DirectionType.Up)
+        If ParentNode = "items" Then _swapActionSteps(SelectedIndex, SelectedIndex + 1)
 
     End Sub
 
@@ -552,7 +562,24 @@ Partial Public Class frmProject
         selRow.Selected = True
 
         XMLUtil.MoveChildNode(gobjXmlDoc, ParentNode, SelectedIndex, DirectionType.Down)
+        If ParentNode = "items" Then _swapActionSteps(SelectedIndex + 1, SelectedIndex + 2)
 
+    End Sub
+
+    ''' <summary>
+    ''' Actions name their copy step by its number, so when two steps trade places their actions
+    ''' trade numbers too.
+    ''' </summary>
+    Private Sub _swapActionSteps(ByVal StepA As Integer, ByVal StepB As Integer)
+        For Each xnAction As Xml.XmlNode In XMLUtil.FindNode("actions", gobjXmlDoc).ChildNodes
+            If xnAction.Attributes("relatestoitem").Value = StepA.ToString Then
+                XMLUtil.AddNodeAttribute("relatestoitem", StepB.ToString, gobjXmlDoc, xnAction)
+            ElseIf xnAction.Attributes("relatestoitem").Value = StepB.ToString Then
+                XMLUtil.AddNodeAttribute("relatestoitem", StepA.ToString, gobjXmlDoc, xnAction)
+            End If
+        Next
+
+        _loadActions()
     End Sub
 
     Private Sub _resetListIndexes(ByVal LV As ListView)

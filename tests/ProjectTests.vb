@@ -128,11 +128,13 @@ Public Module ProjectEditTests
     End Sub
 
     <Test> Public Sub EditProjectSavesRenameOrderEnabledAndRemoval()
-        Dim strFile As String = WriteProject(_item("/a", "/x") & _item("/b", "/y"), _
-            "<action type=""3"" commandtext=""true"" commandshowwindow=""false"" commandwait=""true"" relatestoitem=""2"" occurs=""before"" enabled=""true"" />", "Edit")
+        Dim strFile As String = WriteProject(_item("/a", "/x") & _item("/b", "/y") & _item("/c", "/z"), _
+            "<action type=""3"" commandtext=""b"" commandshowwindow=""false"" commandwait=""true"" relatestoitem=""2"" occurs=""before"" enabled=""true"" />" & _
+            "<action type=""3"" commandtext=""c"" commandshowwindow=""false"" commandwait=""true"" relatestoitem=""3"" occurs=""after"" enabled=""true"" />", "Edit")
         Dim objMain As frmMain = OpenMain(strFile)
         Dim objDoc As New Xml.XmlDocument
 
+        ' Each action keeps to its own copy step as the steps move and one is removed.
         OnDialog(Sub(f)
                      Dim objProject As frmProject = DirectCast(f, frmProject)
                      Dim objItems As DataGridView = _grid(objProject, "lvItem")
@@ -140,11 +142,14 @@ Public Module ProjectEditTests
                      objItems.Rows(1).Selected = True
                      objProject.btnCopyUp.PerformClick()
                      Same("1|True|Dir|/b|/y", _rowText(objItems.Rows(0)), "moved row")
-                     CallPrivate(objProject, "lvItem_CellContentClick", objItems, New DataGridViewCellEventArgs(1, 0))
-                     objItems.Rows(1).Selected = True
+                     Same("Before copy step 1", _grid(objProject, "lvAction").Rows(0).Cells(4).Value, "its action")
+                     CallPrivate(objProject, "lvItem_CellContentClick", objItems, New DataGridViewCellEventArgs(1, 1))
+                     objItems.Rows(0).Selected = True
                      Answer("Yes")
                      objProject.btnRemoveFile.PerformClick()
-                     Same(0, _grid(objProject, "lvAction").Rows.Count, "its action removed from the grid")
+                     Same("1|True|Command Line|c|After copy step 2", _rowText(_grid(objProject, "lvAction").Rows.Cast(Of DataGridViewRow).Single), "the other action")
+                     objItems.Rows(0).Selected = True
+                     objProject.btnCopyDown.PerformClick()
                      Answer("Yes")
                      objProject.btnSave.PerformClick()
                  End Sub)
@@ -152,10 +157,8 @@ Public Module ProjectEditTests
 
         objDoc.Load(strFile)
         Same("Renamed", objDoc.DocumentElement.GetAttribute("name"), "name")
-        Same(1, objDoc.SelectNodes("//item").Count, "steps")
-        Same("/b", objDoc.SelectSingleNode("//item/@source").Value, "the remaining step")
-        Same("false", objDoc.SelectSingleNode("//item/@enabled").Value, "enabled toggled")
-        Same(0, objDoc.SelectNodes("//action").Count, "actions")
+        Same("/c true|/a false", String.Join("|", objDoc.SelectNodes("//item").Cast(Of Xml.XmlElement).Select(Function(i) i.GetAttribute("source") & " " & i.GetAttribute("enabled"))), "steps")
+        Same("c 1", String.Join("|", objDoc.SelectNodes("//action").Cast(Of Xml.XmlElement).Select(Function(a) a.GetAttribute("commandtext") & " " & a.GetAttribute("relatestoitem"))), "actions")
         Check(Messages(0).StartsWith("There is at least one action step") AndAlso Messages(1) = "Overwrite the existing project file?", "questions")
         Same("Project Name:  Renamed", objMain.lblTitle.Text, "title")
     End Sub
