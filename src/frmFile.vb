@@ -586,10 +586,11 @@ Public Class frmFile
             Me.txtWildCard.Enabled = True
             Me.txtExcludeWildCard.Enabled = True
         Else
-            Me.txtWildCard.Enabled = False
+            ' Cleared before they are disabled: clearing one box re-enables the other.
             Me.txtWildCard.Text = ""
-            Me.txtExcludeWildCard.Enabled = False
             Me.txtExcludeWildCard.Text = ""
+            Me.txtWildCard.Enabled = False
+            Me.txtExcludeWildCard.Enabled = False
         End If
     End Sub
 
