@@ -79,6 +79,10 @@ Public Class WindowUtil
 
             Return False
 
+        Finally
+
+            objEventLog.Dispose()
+
         End Try
 
     End Function
