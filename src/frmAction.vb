@@ -156,7 +156,6 @@ Public Class frmAction
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
 
         Dim blnTempRemote As Boolean
-        Dim strMachine As String
         Dim strShowWindow As String
         Dim strWait As String
         Dim actionsNode As XmlNode

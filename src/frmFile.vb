@@ -335,8 +335,6 @@ Public Class frmFile
         End If
 
         'Make sure that if delete destination is checked, the destination is not a root volume
-        Dim blnDestinationHasCredentials As Boolean
-        Dim blnSourceHasCredentials As Boolean
         Dim objElemRoot As System.Xml.XmlNode
         Dim objElemItem As System.Xml.XmlNode
         Dim strDestinationPassword As String
@@ -366,7 +364,6 @@ Public Class frmFile
                 MessageBox.Show(CredentialsSource.ValidationMessage, "Source Credentials", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             Else
-                blnSourceHasCredentials = True
                 strSourceUsername = Me.CredentialsSource.UserName
                 strSourcePassword = Me.CredentialsSource.Password
 
@@ -380,7 +377,6 @@ Public Class frmFile
                 MessageBox.Show(CredentialsDestination.ValidationMessage, "Destination Credentials", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             Else
-                blnDestinationHasCredentials = True
                 strDestinationUsername = Me.CredentialsDestination.UserName
                 strDestinationPassword = Me.CredentialsDestination.Password
 

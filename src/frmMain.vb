@@ -398,7 +398,6 @@ Partial Friend Class frmMain
 #Region " Execution "
 
     Private Sub _executeProject()
-        Dim blnIsDir As Boolean
         Dim blnDifferentialCopy As Boolean
         Dim blnEnabled As Boolean
         Dim blnDeleteDest As Boolean
@@ -647,8 +646,6 @@ Partial Friend Class frmMain
 #Region " Calculate Source and Dest File Counts "
 
     Private Sub _calculateFileCounts()
-        Dim intSourceItemCount As Integer
-        Dim intDestItemCount As Integer
         Dim intSourceCount As Integer
         Dim intDestCount As Integer
         Dim objXmlDests As Xml.XmlNode
