@@ -440,7 +440,7 @@ Public Class frmAction
                 mintCopyStep = 0
             End If
             ' Lower-cased so the comparisons below match values saved in any case.
-            mstrOccurs = System.Convert.ToString(actionItemNode.Attributes("occurs").Value).ToLower
+            mstrOccurs = actionItemNode.Attributes("occurs").Value.ToLower
             If mintCopyStep > 0 Then
 
                 Me.radCopyStep.Checked = True

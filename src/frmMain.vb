@@ -823,7 +823,7 @@ Partial Friend Class frmMain
 
             ' Every action node must carry an occurs attribute, or reading Value fails before
             ' any action runs.
-            strOccursProject = Convert.ToString(objXmlAction.Attributes("occurs").Value)
+            strOccursProject = objXmlAction.Attributes("occurs").Value
 
             If objXmlAction.Attributes("enabled") IsNot Nothing _
             AndAlso objXmlAction.Attributes("enabled").Value = "false" Then
@@ -883,7 +883,7 @@ Partial Friend Class frmMain
             Case ActionType.IISStop, _
                  ActionType.IISStart, _
                  ActionType.IISRestart
-                strServer = Convert.ToString(Node.Attributes("machinename").Value)
+                strServer = Node.Attributes("machinename").Value
 
             Case ActionType.CommandLine
                 strCommand = XMLUtil.GetNodeAttribValue(Node, "commandtext")
@@ -891,7 +891,7 @@ Partial Friend Class frmMain
                 If XMLUtil.GetNodeAttribValue(Node, "commandwait").ToLower = "true" Then blnWaitCommand = True
 
             Case ActionType.RemoteCommandLine
-                strServer = Convert.ToString(Node.Attributes("machinename").Value)
+                strServer = Node.Attributes("machinename").Value
                 strCommand = XMLUtil.GetNodeAttribValue(Node, "commandtext")
                 If XMLUtil.GetNodeAttribValue(Node, "commandwait").ToLower = "true" Then blnWaitCommand = True
 
