@@ -117,13 +117,11 @@ Public Class frmAction
                 Case briretor.Utility.MaxCopy.ActionType.RemoteCommandLine
                     Return "[" & mstrMachineName & "]  " & mstrCommandText
                 Case briretor.Utility.MaxCopy.ActionType.SQL
-                    Dim str As String
                     If Me.menmSQLSource = EnumSQLSource.File Then
-                        str = "[" & mstrConnectionName & "]  " & mstrSQLScriptPath
+                        Return "[" & mstrConnectionName & "]  " & mstrSQLScriptPath
                     Else
-                        str = "[" & mstrConnectionName & "]  " & mstrSQL
+                        Return "[" & mstrConnectionName & "]  " & mstrSQL
                     End If
-                    Return str
             End Select
             Return String.Empty
         End Get
@@ -142,9 +140,8 @@ Public Class frmAction
 #End Region
 #Region " Events "
     Private Sub cboType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboType.SelectedIndexChanged
-        Dim intType As Integer = cboType.SelectedIndex
         ' Show the appropriate UserControl.
-        _loadUCBasedOnType(intType)
+        _loadUCBasedOnType(cboType.SelectedIndex)
     End Sub
     Private Sub frmAction_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         _load()

@@ -56,12 +56,8 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub ToolBar1_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar1.ButtonClick
-        Dim strToolTag As String
-
         ' Matches the lowercase Tag values "new" and "open" set in the designer.
-        strToolTag = Convert.ToString(e.Button.Tag).ToLower
-
-        Select Case strToolTag
+        Select Case Convert.ToString(e.Button.Tag).ToLower
             Case "new" : _newFile()
             Case "open" : _openFile()
         End Select
@@ -738,7 +734,6 @@ Partial Friend Class frmMain
 
     Private Sub DisplayStatus(ByVal Message As String, ByVal ShowTotalExecutionTime As Boolean)
         Dim dtNow As Date
-        Dim strNow As String
 
         ' Under Mono two threads that paint one control crash it, so the run thread hands its lines
         ' to the form's thread.
@@ -749,9 +744,7 @@ Partial Friend Class frmMain
 
         dtNow = DateTime.Now
 
-        strNow = dtNow.ToString
-
-        Message = "[" & strNow & "] " & Message
+        Message = "[" & dtNow.ToString & "] " & Message
 
         If ShowTotalExecutionTime Then
             Dim objTotalExeTime As TimeSpan
@@ -771,7 +764,6 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub DisplayRedStatus(ByVal Message As String)
-        Dim strNow As String
         Dim objItem As ListViewItem
 
         If lstStatus.InvokeRequired Then
@@ -779,9 +771,7 @@ Partial Friend Class frmMain
             Exit Sub
         End If
 
-        strNow = DateTime.Now.ToString
-
-        Message = "[" & strNow & "] " & Message
+        Message = "[" & DateTime.Now.ToString & "] " & Message
 
         objItem = lstStatus.Items.Add(Message)
 

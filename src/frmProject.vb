@@ -308,11 +308,10 @@ Partial Public Class frmProject
     ''' Later lookups expect both to exist.
     ''' </summary>
     Private Function _createNewProject() As Xml.XmlDocument
-        Dim oXNItems As Xml.XmlNode
-        Dim oXdProject As New Xml.XmlDocument
+        Dim oXdProject As Xml.XmlDocument
 
         oXdProject = XMLUtil.CreateNewDocument("MaxCopyProject")
-        oXNItems = XMLUtil.AddDocumentNode("items", oXdProject)
+        XMLUtil.AddDocumentNode("items", oXdProject)
         XMLUtil.AddDocumentNode("actions", oXdProject)
 
         Return oXdProject
