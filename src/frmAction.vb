@@ -152,7 +152,7 @@ Public Class frmAction
     End Sub
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
 
-        Dim blnTempRemote As Boolean
+        Dim blnRemote As Boolean
         Dim strShowWindow As String
         Dim strWait As String
         Dim actionsNode As XmlNode
@@ -191,14 +191,14 @@ Public Class frmAction
                 ' The panel holds exactly one control, since _loadUCBasedOnType clears it before
                 ' adding, so Controls(0) is the detail control for the type selected in cboType.
                 Dim ucInfo As ucIISInfo = DirectCast(pnlDetailControl.Controls(0), ucIISInfo)
-                blnTempRemote = (ucInfo.IISLocation = IISLocationType.Remote)
-                If blnTempRemote Then
+                blnRemote = (ucInfo.IISLocation = IISLocationType.Remote)
+                If blnRemote Then
                     mstrMachineName = ucInfo.MachineName
                 Else
                     mstrMachineName = "local"
                 End If
                 ' A local server never fails this check, since its name was just set to "local".
-                If blnTempRemote And mstrMachineName.Length = 0 Then
+                If blnRemote And mstrMachineName.Length = 0 Then
                     Me.Cursor = Cursors.Arrow
                     WindowUtil.DisplayMessage(Me, "Please enter the remote machine name.")
                     Exit Sub
@@ -339,7 +339,7 @@ Public Class frmAction
         Me.Close()
 
     End Sub
-    Private Sub optCopyStep_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radCopyStep.CheckedChanged
+    Private Sub radCopyStep_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles radCopyStep.CheckedChanged
         _toggleRelationEnabled(radCopyStep.Checked)
     End Sub
     Private Sub radOccurAfter_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles radOccurAfter.CheckedChanged

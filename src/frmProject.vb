@@ -396,7 +396,7 @@ Partial Public Class frmProject
         lvAction.Rows.Clear()
 
         Dim oXN As Xml.XmlNode = XMLUtil.FindNode("actions", gobjXmlDoc)
-        Dim ActionType As ActionType
+        Dim eActionType As ActionType
         Dim intActionIndex As Integer = 0
         Dim strAction, strDetail, strOccurs, strCopyStep As String
         Dim blnEnabled As Boolean
@@ -412,10 +412,10 @@ Partial Public Class frmProject
 
             ' The attribute must hold the numeric enum value. Text that does not convert to a
             ' number fails the implicit conversion.
-            ActionType = xnAction.Attributes("type").Value
-            strAction = Me._getActionDisplay(ActionType)
+            eActionType = xnAction.Attributes("type").Value
+            strAction = Me._getActionDisplay(eActionType)
 
-            Select Case ActionType
+            Select Case eActionType
                 Case ActionType.IISStop, ActionType.IISStart, ActionType.IISRestart
                     strDetail = xnAction.Attributes("machinename").Value
                 Case ActionType.CommandLine
@@ -470,11 +470,11 @@ Partial Public Class frmProject
                 ' IIf evaluates both branches, and Convert.ToInt32 throws on a non-numeric
                 ' step. A step of 0 or less shows no number, e.g. ("before","0") gives "Before
                 ' copy step ", and ("after","3") gives "After copy step 3".
-                Dim intCopyStep As String = System.Convert.ToString(IIf(System.Convert.ToInt32(CopyStep) > 0, CopyStep, ""))
-                strOccurDisplay = "Before copy step " & intCopyStep
+                Dim strCopyStep As String = System.Convert.ToString(IIf(System.Convert.ToInt32(CopyStep) > 0, CopyStep, ""))
+                strOccurDisplay = "Before copy step " & strCopyStep
             Case "after"
-                Dim intCopyStep As String = System.Convert.ToString(IIf(System.Convert.ToInt32(CopyStep) > 0, CopyStep, ""))
-                strOccurDisplay = "After copy step " & intCopyStep
+                Dim strCopyStep As String = System.Convert.ToString(IIf(System.Convert.ToInt32(CopyStep) > 0, CopyStep, ""))
+                strOccurDisplay = "After copy step " & strCopyStep
             Case "beforeproject"
                 strOccurDisplay = "Before copy steps"
             ' An empty value counts as after the project. Any other value returns Nothing.
