@@ -18,7 +18,7 @@ Module Program
     Public gblnCloseOnFinish As Boolean
 
     Private Const REG_KEY As String = "software\briretor\maxcopy"
-    Private Const MOST_RECENT_COUNT As Integer = 5
+    Friend Const MOST_RECENT_COUNT As Integer = 5
 
 #End Region
 

@@ -240,7 +240,7 @@ Partial Friend Class frmMain
         Dim objRegKey As Microsoft.Win32.RegistryKey
         objRegKey = RegistryUtil.GetUserRegKey("software\briretor\maxcopy", True)
 
-        For i = 1 To 5
+        For i = 1 To MOST_RECENT_COUNT
             If objRegKey.GetValue("mostrecent_" & i.ToString) IsNot Nothing Then
                 ' The separator depends on slot 1 alone. Entries from slots 2 to 5 appear
                 ' without one when slot 1 is absent.
