@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports BrireTor.Common
-Imports BrireTor.Common.MaxCopy
 Imports BrireTor.Common.Util
 
 Partial Public Class frmProject
