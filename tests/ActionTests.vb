@@ -3,7 +3,7 @@ Imports System.Net.Sockets
 Imports Npgsql
 
 ''' <summary>
-''' Issue 4: actions run by frmMain's own run, and frmAction's save and load.
+''' Actions run by frmMain's own run, and frmAction's save and load.
 ''' </summary>
 Public Module ActionTests
 

@@ -2,7 +2,7 @@ Imports System.Xml
 Imports briretor.Common.Util
 
 ''' <summary>
-''' Issue 2: options, the help menu, the status line viewer, Exit, and XMLUtil's rules.
+''' Options, the help menu, the status line viewer, Exit, and XMLUtil's rules.
 ''' </summary>
 Public Module OptionsTests
 

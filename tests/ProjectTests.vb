@@ -1,7 +1,7 @@
 Imports System.Xml
 
 ''' <summary>
-''' Issue 2: the start, the project editor and the main window's menus.
+''' The start, the project editor and the main window's menus.
 ''' </summary>
 Public Module ProjectTests
 

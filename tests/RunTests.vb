@@ -3,7 +3,7 @@ Imports System.Threading
 Imports briretor.Common.Util
 
 ''' <summary>
-''' Issue 3: running a project's copy steps through frmMain's own run.
+''' Running a project's copy steps through frmMain's own run.
 ''' </summary>
 Public Module RunTests
 
